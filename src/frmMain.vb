@@ -110,6 +110,8 @@ Friend Class frmMain
 		If DcamInitialize() <> 0 Then
 			If DcamOpen() <> 0 Then
 				ConnectionUnit = True
+			Else
+				Call DcamUninitialize()
 			End If
 		End If
 
