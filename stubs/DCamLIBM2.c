@@ -19,7 +19,8 @@
 #define SENSOR_HEIGHT 480
 #define SENSOR_BITS 12
 
-static int initialized, opened, capturing, frameFilled;
+/* A capture fills its frame at once, so "capturing" also means the frame is complete. */
+static int initialized, opened, capturing;
 static int driveMode, gain, offset, binning, modelNumber, triggerPolarity, triggerMode;
 
 static int plugged(void)
@@ -39,7 +40,7 @@ int DcamUninitialize(void)
 {
     if (!initialized)
         return 0;
-    initialized = opened = capturing = frameFilled = 0;
+    initialized = opened = capturing = 0;
     return 1;
 }
 
@@ -55,7 +56,7 @@ int DcamClose(void)
 {
     if (!opened)
         return 0;
-    opened = capturing = frameFilled = 0;
+    opened = capturing = 0;
     return 1;
 }
 
@@ -120,7 +121,7 @@ int DcamCapture(void *pImageBuff, int nBuffSize)
         count = SENSOR_WIDTH * SENSOR_HEIGHT;
     for (i = 0; i < count; i++)
         pixel[i] = (unsigned short)((i % SENSOR_WIDTH * 4 + i / SENSOR_WIDTH * 3 + offset) % (1 << SENSOR_BITS));
-    capturing = frameFilled = 1;
+    capturing = 1;
     return 1;
 }
 
@@ -129,8 +130,7 @@ int DcamWait(int *pStatus, int nTimeout)
     (void)nTimeout;
     if (!opened || !capturing)
         return 0;
-    if (frameFilled)
-        *pStatus = DCAM_WAITSTATUS_COMPLETED;
+    *pStatus = DCAM_WAITSTATUS_COMPLETED;
     return 1;
 }
 
@@ -138,6 +138,6 @@ int DcamStop(void)
 {
     if (!opened)
         return 0;
-    capturing = frameFilled = 0;
+    capturing = 0;
     return 1;
 }
