@@ -61,10 +61,11 @@ Friend Class fMain
 
             Call DcamCapture(ptrImgBuffer, nImgSizeByte)
 
-            ' Repeats until DcamWait sets nError to 0; no other value ends the loop.
+            ' Repeats until DcamWait sets nError to 0. A failed DcamWait (e.g. no open unit) ends it
+            ' with nError still 1, which is reported below.
             Do
 
-                Call DcamWait(nError, 0)
+                If DcamWait(nError, 0) = 0 Then Exit Do
 
                 If (nError = 0) Then Exit Do
 

@@ -139,4 +139,32 @@ Public Class FormTests
         Assert.Equal(DCAM_UNTSTATE_UNIT, UnitState())
     End Sub
 
+    <Fact>
+    Public Sub Capture_WithNoUnit_ReportsTheErrorInsteadOfWaitingForever()
+        Environment.SetEnvironmentVariable(NoUnit, "1")
+        Dim shown As String = Nothing
+        Dim ui As New Thread(
+            Sub()
+                Dim closer As New System.Windows.Forms.Timer() With {.Interval = 100}
+                AddHandler closer.Tick,
+                    Sub()
+                        For Each box In Application.OpenForms.OfType(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                            shown = CStr(box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box))
+                            box.Close()
+                        Next
+                    End Sub
+                closer.Start()
+                Using form As New fMain()
+                    form.Show()
+                    form.cmdCapture.PerformClick()
+                End Using
+                closer.Dispose()
+            End Sub)
+        ui.IsBackground = True
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        Assert.True(ui.Join(30000))
+        Assert.Equal("Error Capture.", shown)
+    End Sub
+
 End Class
