@@ -67,15 +67,15 @@ Friend Class frmMain
 		' shown.
 		If DcamGetUnitState(untState) <> 0 Then
 
-			' The open flag stays True after this close, so a later state 1 reopens the unit.
-			If untState = 2 And _
+			' The open flag stays True after this close, so a later DCAM_UNTSTATE_UNIT reopens the unit.
+			If untState = DCAM_UNTSTATE_NOUNIT And _
 				m_UntOpenFlag = True Then
 
 				'Disconnection Unit
 				DisconnectionUnit()
 				CheckUnit()
 
-			ElseIf untState = 1 And _
+			ElseIf untState = DCAM_UNTSTATE_UNIT And _
 				m_UntOpenFlag = True Then
 
 				'Connection Unit
@@ -155,19 +155,19 @@ Friend Class frmMain
 			' States outside 0 to 4 leave the label unchanged but still return True.
 			Select Case untState
 
-				Case 0
+				Case DCAM_UNTSTATE_NON
 					lblState.Text = "Non-connection" & vbCrLf & "No unit found"
 
-				Case 1
+				Case DCAM_UNTSTATE_UNIT
 					lblState.Text = "Non-connection" & vbCrLf & "Unit found"
 
-				Case 2
+				Case DCAM_UNTSTATE_NOUNIT
 					lblState.Text = "Connection" & vbCrLf & "No unit found"
 
-				Case 3
+				Case DCAM_UNTSTATE_CONNECT
 					lblState.Text = "Connection" & vbCrLf & "Unit found"
 
-				Case 4
+				Case DCAM_UNTSTATE_BOOT
 					lblState.Text = "Connection" & vbCrLf & "Unit found" & vbCrLf & "(during the boot process)"
 
 			End Select
