@@ -32,14 +32,14 @@ Friend Class fMain
         DcamOpen()
 
         '--- set DCAM parameter ---
-        DcamSetDriveMode(1, 3000)
+        DcamSetDriveMode(DCAM_DRVMODE_STANDBY, 3000)
         DcamSetGain(1)
         DcamSetOffset(10)
-        DcamSetBinning(0)
-        DcamSetModelNumber(0)
-        DcamSetTriggerPolarity(1)
-        DcamSetTriggerMode(2)
-        DcamSetTriggerMode(0)
+        DcamSetBinning(DCAM_BINNING_1X1)
+        DcamSetModelNumber(DCAM_MODEL_NUMBER01)
+        DcamSetTriggerPolarity(DCAM_TRIGPOL_NEGATIVE)
+        DcamSetTriggerMode(DCAM_TRIGMODE_EXT_LEVEL1)
+        DcamSetTriggerMode(DCAM_TRIGMODE_INT)
         DcamGetBitPerPixel(nBit)
         DcamGetImageSize(nWidth, nHeight)
         nPixel = nWidth * nHeight
@@ -77,7 +77,7 @@ Friend Class fMain
             '--- Save image as tiff format file. ---
             If nError = 0 Then
                 ' Saves from the unmanaged buffer, so this must run before FreeHGlobal.
-                Call DcamImgTiffSave("Sample.tif", ptrImgBuffer, nWidth, nHeight, 16, nBit)
+                Call DcamImgTiffSave("Sample.tif", ptrImgBuffer, nWidth, nHeight, DCAM_BITPIXEL_16, nBit)
             Else
                 MsgBox("Error Capture.", MsgBoxStyle.Critical)
             End If
