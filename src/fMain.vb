@@ -13,14 +13,14 @@ Friend Class fMain
 
     Private Sub cmdCapture_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCapture.Click
 
-        Dim nError As Integer ' error checking
+        Dim nStatus As Integer ' wait status
         Dim nWidth As Integer, nHeight As Integer ' image size.
         Dim nPixel As Integer ' number of image data pixels
         Dim nImgSizeByte As Integer ' number of byte of frame buffer.
         Dim uBuff() As Short, nBit As Integer
 
         '--- initialize variable ---
-        nError = 1
+        nStatus = DCAM_WAITSTATUS_UNCOMPLETED
         nWidth = 0
         nHeight = 0
         nPixel = 0
@@ -61,13 +61,14 @@ Friend Class fMain
 
             Call DcamCapture(ptrImgBuffer, nImgSizeByte)
 
-            ' Repeats until DcamWait sets nError to 0. A failed DcamWait (e.g. no open unit) ends it
-            ' with nError still 1, which is reported below.
+            ' Repeats until DcamWait sets nStatus to DCAM_WAITSTATUS_COMPLETED. A failed DcamWait (e.g.
+            ' no open unit) ends it with nStatus still DCAM_WAITSTATUS_UNCOMPLETED, which is reported
+            ' below.
             Do
 
-                If DcamWait(nError, 0) = 0 Then Exit Do
+                If DcamWait(nStatus, 0) = 0 Then Exit Do
 
-                If (nError = 0) Then Exit Do
+                If (nStatus = DCAM_WAITSTATUS_COMPLETED) Then Exit Do
 
             Loop
 
@@ -75,7 +76,7 @@ Friend Class fMain
             Call Runtime.InteropServices.Marshal.Copy(ptrImgBuffer, uBuff, 0, nPixel)
 
             '--- Save image as tiff format file. ---
-            If nError = 0 Then
+            If nStatus = DCAM_WAITSTATUS_COMPLETED Then
                 ' Saves from the unmanaged buffer, so this must run before FreeHGlobal.
                 Call DcamImgTiffSave("Sample.tif", ptrImgBuffer, nWidth, nHeight, DCAM_BITPIXEL_16, nBit)
             Else
