@@ -43,9 +43,9 @@ Friend Class fMain
         DcamGetBitPerPixel(nBit)
         DcamGetImageSize(nWidth, nHeight)
         nPixel = nWidth * nHeight
-        ' If the array allocation fails, execution jumps to L0 so the camera is still stopped,
+        ' If the array allocation fails, execution jumps to CleanUp so the camera is still stopped,
         ' closed and uninitialized.
-        On Error GoTo L0
+        On Error GoTo CleanUp
         ReDim uBuff(nPixel - 1)
         On Error GoTo 0
         ' Two bytes per 16-bit pixel, e.g. 640 x 480 = 307200 pixels gives 614400 bytes.
@@ -85,7 +85,7 @@ Friend Class fMain
 
         End If
 
-L0:
+CleanUp:
         Runtime.InteropServices.Marshal.FreeHGlobal(ptrImgBuffer)
 
         '--- DCAM stop, close DCAM, uninitialize DCAM ---
